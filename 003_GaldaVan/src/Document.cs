@@ -129,7 +129,7 @@ namespace GaldaVan
         //
         // Summary:
         //     Notify the progress of generating pdf
-        public event EventHandler<ProgressEventArgs> Progress;
+        public event EventHandler<DocumentProgressEventArgs> Progress;
 
         /// <summary>
         /// Null until the native side supplies a handle. DeleteDocument resets it to null.
@@ -139,7 +139,7 @@ namespace GaldaVan
         //
         // Summary:
         //     A virtual function,you can overwrite it and get progress
-        public virtual void OnProgress(ProgressEventArgs e)
+        public virtual void OnProgress(DocumentProgressEventArgs e)
         {
             // Handler exceptions propagate to the caller of OnProgress.
             try
@@ -221,33 +221,33 @@ namespace GaldaVan
         //
         //   options:
         //     Document.PdfOptions object
-        private unsafe void FillPdfOption(tagMZPDFOPTIONSW* pPdfOption, PdfOptions options)
+        private void FillPdfOption(ref MZPDFOPTIONSW pPdfOption, PdfOptions options)
         {
-            *(int*)pPdfOption = Marshal.SizeOf(typeof(tagMZPDFOPTIONSW));
-            *(int*)((byte*)pPdfOption + 8) = (int)options.Version;
-            *(int*)((byte*)pPdfOption + 12) = (options.Pdfcompress ? 1 : 0);
-            *(int*)((byte*)pPdfOption + 16) = (options.Jpgcompress ? 1 : 0);
-            *(int*)((byte*)pPdfOption + 20) = Tools.CopyString(options.Title);
-            *(int*)((byte*)pPdfOption + 24) = Tools.CopyString(options.Subject);
-            *(int*)((byte*)pPdfOption + 28) = Tools.CopyString(options.Author);
-            *(int*)((byte*)pPdfOption + 32) = Tools.CopyString(options.Keywords);
-            *(int*)((byte*)pPdfOption + 36) = (int)options.PageMode;
-            *(int*)((byte*)pPdfOption + 40) = (int)options.PageLayout;
-            *(int*)((byte*)pPdfOption + 48) = (int)options.PageNo;
-            *(int*)((byte*)pPdfOption + 52) = (int)options.Magnification;
-            *(int*)((byte*)pPdfOption + 56) = (int)options.CustomMag;
-            *(int*)((byte*)pPdfOption + 60) = (int)options.JpgQuality;
-            *(int*)((byte*)pPdfOption + 4) = 0;
+            pPdfOption.StructSize = (uint)Marshal.SizeOf(typeof(MZPDFOPTIONSW));
+            pPdfOption.Version = options.Version;
+            pPdfOption.PDFCompress = options.Pdfcompress;
+            pPdfOption.JPGCompress = options.Jpgcompress;
+            pPdfOption.Title = options.Title;
+            pPdfOption.Subject = options.Subject;
+            pPdfOption.Author = options.Author;
+            pPdfOption.Keywords = options.Keywords;
+            pPdfOption.PageMode = options.PageMode;
+            pPdfOption.PageLayout = options.PageLayout;
+            pPdfOption.Page = options.PageNo;
+            pPdfOption.Magnification = options.Magnification;
+            pPdfOption.CustomMagnification = options.CustomMag;
+            pPdfOption.JPGQuality = options.JpgQuality;
+            pPdfOption.Flags = 0;
             // Content bit mask: image is 1, text is 2 and graphics is 4. For example, enabling
             // image and text gives 3, and enabling all three gives 7.
             int num = (options.PdfGenerateGraphics ? 4 : 0) | (options.PdfGenerateImage ? 1 : 0) | (options.PdfGenerateText ? 2 : 0);
-            *(int*)((byte*)pPdfOption + 4) = num;
-            *(int*)((byte*)pPdfOption + 44) = 0;
+            pPdfOption.Flags = (uint)num;
+            pPdfOption.Interface = 0;
             // Inverted mask: a bit is set when the item is hidden. Toolbar is 1, menu bar is 2 and
             // window UI is 4, so the default all-false options give 7 and showing everything gives
             // 0.
             int num2 = (options.PdfShowMenuBar ? 0 : 2) | (options.PdfShowToolbar ? 0 : 1) | (options.PdfShowWindowUI ? 0 : 4);
-            *(int*)((byte*)pPdfOption + 44) = num2;
+            pPdfOption.Interface = (uint)num2;
         }
 
         //
@@ -278,6 +278,23 @@ namespace GaldaVan
 
         //
         // Summary:
+        //     Create the native document
+        //
+        // Exceptions:
+        //   T:GaldaVan.DocumentException:
+        public unsafe void CreateDocument()
+        {
+            IntPtr handle;
+            int num = MzPdfWrapper.mzCreateDocument(out handle);
+            if (num < 0)
+            {
+                CheckError(num);
+            }
+            _galdaVanHandle = (void*)handle;
+        }
+
+        //
+        // Summary:
         //     Start render a page with default information
         //
         // Parameters:
@@ -300,20 +317,13 @@ namespace GaldaVan
         //   T:System.OutOfMemoryException:
         //
         //   T:GaldaVan.DocumentException:
-        public unsafe void StartPage(uint uIndex,double dPageWidth,double dPageHeight,PageInfo pageInfo,int nFlags)
+        public unsafe bool StartPage(uint uIndex,double dPageWidth,double dPageHeight,PageInfo pageInfo,int nFlags)
         {
-            // The page info buffer comes from the native allocator, not the managed heap.
-            tagMZPAGEINFO* ptr = (tagMZPAGEINFO*)Module1.@new((uint)Marshal.SizeOf(typeof(tagMZPAGEINFO)));
-            // A null result from the allocator is reported as a DocumentException, not as
-            // OutOfMemoryException.
-            if (ptr == null)
-            {
-                throw new DocumentException(Errors.NoMemory, "No memory");
-            }
-            *(int*)ptr = Marshal.SizeOf(typeof(tagMZPAGEINFO));
+            MZPAGEINFO ptr = new MZPAGEINFO();
+            ptr.uStructSize = (uint)Marshal.SizeOf(typeof(MZPAGEINFO));
             // The size goes in the first field so the native side can verify the structure it
             // receives.
-            int num = Module1.mzStartPage(_galdaVanHandle, uIndex, dPageWidth, dPageHeight, ptr, nFlags);
+            int num = MzPdfWrapper.mzStartPage((IntPtr)_galdaVanHandle, uIndex, dPageWidth, dPageHeight, ref ptr, nFlags);
             if (num < 0)
             {
                 CheckError(num);
@@ -324,17 +334,18 @@ namespace GaldaVan
             {
                 // The native side provides a device context, which GDI+ wraps for drawing on the
                 // page.
-                IntPtr hdc = new IntPtr(*(int*)((byte*)ptr + 4));
+                IntPtr hdc = ptr.hPageDC;
                 pageInfo.SetPageGraphics = Graphics.FromHdc(hdc);
-                pageInfo.SetxDPI = *(double*)((byte*)ptr + 8);
-                pageInfo.SetyDPI = *(double*)((byte*)ptr + 16);
-                int num2 = *(int*)((byte*)ptr + 28);
-                int num3 = *(int*)((byte*)ptr + 24);
+                pageInfo.SetxDPI = ptr.xDPI;
+                pageInfo.SetyDPI = ptr.yDPI;
+                int num2 = ptr.rcPagePx.top;
+                int num3 = ptr.rcPagePx.left;
                 // The native structure stores left, top, right and bottom. For example, 10, 20,
                 // 610 and 820 give a 600 by 800 rectangle at (10, 20).
-                Rectangle setPageRectangle = new Rectangle(num3, num2, *(int*)((byte*)ptr + 32) - num3, *(int*)((byte*)ptr + 36) - num2);
+                Rectangle setPageRectangle = new Rectangle(num3, num2, ptr.rcPagePx.right - num3, ptr.rcPagePx.bottom - num2);
                 pageInfo.SetPageRectangle = setPageRectangle;
             }
+            return num == (int)Errors.Success;
         }
 
         //
@@ -345,7 +356,7 @@ namespace GaldaVan
         //   T:GaldaVan.DocumentException:
         public unsafe void EndCurrentPage()
         {
-            int num = Module1.mzEndCurrentPage(_galdaVanHandle);
+            int num = MzPdfWrapper.mzEndCurrentPage((IntPtr)_galdaVanHandle);
             if (num < 0)
             {
                 CheckError(num);
@@ -360,7 +371,43 @@ namespace GaldaVan
         //   T:GaldaVan.DocumentException:
         public unsafe void CloseDocument()
         {
-            int num = Module1.mzCloseDocument(_galdaVanHandle);
+            int num = MzPdfWrapper.mzCloseDocument((IntPtr)_galdaVanHandle);
+            if (num < 0)
+            {
+                CheckError(num);
+            }
+        }
+
+        //
+        // Summary:
+        //     Generate the pdf file of the closed document
+        //
+        // Parameters:
+        //   fileName:
+        //     pdf file name
+        //
+        //   options:
+        //     Document.PdfOptions object, null for the defaults
+        //
+        // Exceptions:
+        //   T:GaldaVan.DocumentException:
+        public unsafe void GeneratePDF(string fileName, PdfOptions options)
+        {
+            MZPDFOPTIONSW pdfOption = new MZPDFOPTIONSW();
+            FillPdfOption(ref pdfOption, options ?? new PdfOptions());
+            // The delegate and the thunk handle stay alive until the native call returns.
+            MzPdfWrapper.PDFProgressCallback callback = DocumentThunk.PDFProgressCallBack;
+            IntPtr pData = new DocumentThunk(this).GetThunkHandle();
+            int num;
+            try
+            {
+                num = MzPdfWrapper.mzGeneratePDFW((IntPtr)_galdaVanHandle, fileName, ref pdfOption, callback, pData);
+            }
+            finally
+            {
+                GC.KeepAlive(callback);
+                DocumentThunk.FreeThunkHandle(pData);
+            }
             if (num < 0)
             {
                 CheckError(num);
@@ -375,7 +422,7 @@ namespace GaldaVan
         //   T:GaldaVan.DocumentException:
         public unsafe void DeleteDocument()
         {
-            int num = Module1.mzDeleteDocument(_galdaVanHandle);
+            int num = MzPdfWrapper.mzDeleteDocument((IntPtr)_galdaVanHandle);
             // The handle is cleared before the error check, so a throw still leaves the object
             // without a stale handle.
             _galdaVanHandle = (void*)0;
@@ -402,15 +449,9 @@ namespace GaldaVan
         //   T:GaldaVan.DocumentException:
         public unsafe static void UnlockKey(string UserName, string Password)
         {
-            // ANSI copies are made for the native call. The user name and password are never
-            // stored.
-            sbyte* szName = Tools.CopyStringAnsi(UserName);
-            sbyte* szPass = Tools.CopyStringAnsi(Password);
-            int num = Module1.mzUnlockKey(szName, szPass);
-            // Both buffers are freed before CheckError, so they are released even when the unlock
-            // fails.
-            Module1.delete(szName);
-            Module1.delete(szPass);
+            // The wrapper passes ANSI copies to the native call. The user name and password are
+            // never stored.
+            int num = MzPdfWrapper.mzUnlockKey(UserName, Password);
             if (num < 0)
             {
                 CheckError(num);
@@ -418,11 +459,11 @@ namespace GaldaVan
         }
 
 
-        protected void raise_Progress(object value0, ProgressEventArgs value1)
+        protected void raise_Progress(object value0, DocumentProgressEventArgs value1)
         {
             // The handler is copied to a local first, so an unsubscribe between the null check and
             // the call cannot cause a null invocation.
-            EventHandler<ProgressEventArgs> eventHandler = Progress;
+            EventHandler<DocumentProgressEventArgs> eventHandler = Progress;
             if (eventHandler != null)
             {
                 eventHandler(value0, value1);

@@ -110,8 +110,8 @@ namespace GaldaVan
             _version = PdfVersion.OneDotThree;
             _pdfcompress = true;
             _jpgcompress = true;
-            // Null text fields are still passed through Tools.CopyString when the options are
-            // filled in.
+            // Null text fields reach the native side as null strings when the options are filled
+            // in.
             _title = null;
             _subject = null;
             _author = null;
