@@ -9,7 +9,7 @@ Public Class MainFrmTests
         Using form As New HelloPDF.MainFrm()
             form.Show()
             form.Controls("GeneratedTxt").Text = "Hello test"
-            Dim driver As New ModalDriver(pdfFile)
+            Dim driver As New ModalDriver(ModalDriver.SaveAs(pdfFile))
             driver.Click(form, "GenerateBtn_Click")
             ' The save dialog, then at most the "Can't open" message of a machine with no viewer.
             Assert.InRange(driver.Captions.Count, 1, 2)

@@ -116,6 +116,21 @@ Public Class MainForm
         Loop
     End Sub ' RepFillDataRandomly
 
+    ''' <summary>
+    ''' Turns the inch sizes into pixels at the given resolution. At 96 dpi the gap between pages
+    ''' is 58, the page bottom 1056 and a cell 139 wide, which leaves room for 37 rows.
+    ''' </summary>
+    Private Sub Repcalculation(ByVal dpiX As Double, ByVal dpiY As Double)
+        Me._vSpaceBtweenPages = vspace_btween_pages * dpiY
+        Me._xPageOffset = x_page_offset * dpiX
+        Me._tableCellHeight = table_cell_height * dpiY
+        Me._tableCellWidth = table_cell_width * dpiX
+        Me._pageFooterHeight = page_footer_height * dpiY
+        Me._pageHeaderHeight = page_header_height * dpiY
+        Me._xTableOffset = x_table_offset * dpiX
+        Me._pageRectagle = New Rectangle(0, 0, page_width_inch * dpiX, page_height_inch * dpiY)
+    End Sub ' Repcalculation
+
     Private Sub Main_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ' create resources
         Dim cover_bitmap As System.Drawing.Bitmap = New System.Drawing.Bitmap(Me.GetType(), "CoverBitmap.bmp")
@@ -129,6 +144,10 @@ Public Class MainForm
         Me._greenBrush = New SolidBrush(Color.Green)
         Me._blueBrush = New SolidBrush(Color.Blue)
         Me._blackBrush = New SolidBrush(Color.Black)
+
+        ' Creates the fonts: table text fits a 0.27 inch cell.
+        Me._pageFont = New Font("Arial", 10)
+        Me._coverPageFont = New Font("Times New Roman", 24)
 
         Me._drawFormat = New StringFormat()
         Me._drawFormat.Alignment = StringAlignment.Center
@@ -370,7 +389,7 @@ Public Class MainForm
             ' on each side to 47.
             rectangle.Inflate(-(rectangle.Width / 3), -2)
 
-            DrawIconImage(graphics, _icons(_employeeData(rows).iconID), rectangle)
+            DrawIconImage(graphics, _icons(_employeeData(rows * pageNumber).iconID), rectangle)
 
             rows = rows + 1
         Loop

@@ -454,7 +454,7 @@ Partial Class PdfOptionDlg
     Private _cmbVersion As System.Windows.Forms.ComboBox
     Private groupBox1 As System.Windows.Forms.GroupBox
     Private _chkCompressPDF As System.Windows.Forms.CheckBox
-    Private _chkCompressJPG As System.Windows.Forms.CheckBox
+    Private WithEvents _chkCompressJPG As System.Windows.Forms.CheckBox
     Private groupBox3 As System.Windows.Forms.GroupBox
     Private _cmbPagemode As System.Windows.Forms.ComboBox
     Private label8 As System.Windows.Forms.Label

@@ -161,7 +161,7 @@ Partial Public Class PdfOptionDlg
             _edtJpgQuality.SelectAll()
         End If
     End Sub
-    Private Sub JpgCompressClicked(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub JpgCompressClicked(ByVal sender As Object, ByVal e As EventArgs) Handles _chkCompressJPG.Click
         _edtJpgQuality.Enabled = _chkCompressJPG.Checked
     End Sub
 End Class

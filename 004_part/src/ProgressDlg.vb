@@ -14,7 +14,7 @@ Public Class ProgressDlg
         Return _cancel
     End Function
 
-    Public Overloads Sub Progress(ByVal sender As Object, ByVal e As GaldaVan.ProgressEventArgs)
+    Public Overloads Sub Progress(ByVal sender As Object, ByVal e As GaldaVan.DocumentProgressEventArgs)
         progressBarCurrentPage.Value = e.CurrentPageProgress
         ' Page 3 of 12 gives 25 percent.
         progressBarTotalPages.Value = CInt(e.CurrentPage * 100 / e.TotalPage)
