@@ -141,6 +141,9 @@ Partial Public Class PdfOptionDlg
     Private Sub PdfOptionDlg_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         ' Closing is turned into hiding so that the same instance, and the options in it, survive
         ' and can be shown again. Closing never disposes the form, so the owner must dispose it.
+        ' ShowDialog's close keeps the form as it is; a modal close that is cancelled instead
+        ' leaves the owner window blocked under Mono.
+        If Me.Modal Then Return
         e.Cancel = True
         Me.Hide()
     End Sub
