@@ -100,6 +100,8 @@ Public Class MainFormTests
                                  Edit("_edtTitlete", "Kept")(dialog)
                                  ModalDriver.Press("Ok")(dialog)
                              End Sub).Click(_form, "pDFOptionsToolStripMenuItem_Click")
+        ' Closed, the dialog leaves the report window usable.
+        Assert.True(_form.Enabled)
         Assert.Equal({"100", "1"}, quality)
         Assert.False(qualityEnabled)
         Assert.Equal("Kept", OptionDlg.Options.Title)
