@@ -313,6 +313,9 @@ namespace GaldaVan
         //   nFlags:
         //     anti-anliasing text
         //
+        // Returns:
+        //     true when the page opened
+        //
         // Exceptions:
         //   T:System.OutOfMemoryException:
         //
