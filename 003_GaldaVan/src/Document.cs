@@ -190,6 +190,8 @@ namespace GaldaVan
                     throw new DocumentException(Errors.UserAbort, "User abort");
                 case (int)Errors.DocumentEmpty:
                     throw new DocumentException(Errors.DocumentEmpty, "Document empty");
+                case (int)Errors.DocumentClosed:
+                    throw new DocumentException(Errors.DocumentClosed, "Document closed");
                 case (int)Errors.DocumentNotClosed:
                     throw new DocumentException(Errors.DocumentNotClosed, "Document not closed");
                 case (int)Errors.PageAlreadyClosed:
@@ -261,15 +263,21 @@ namespace GaldaVan
         }
 
         /// <summary>
-        /// Close runs before Delete because Delete clears the handle. Errors are swallowed so that
-        /// Dispose never throws.
+        /// Close runs before Delete because Delete clears the handle, and Delete runs even when
+        /// Close fails. Errors are swallowed so that Dispose never throws.
         /// </summary>
         private void DisposeAndNoThrow()
         {
             try
             {
-                this.CloseDocument();
-                this.DeleteDocument();
+                try
+                {
+                    this.CloseDocument();
+                }
+                finally
+                {
+                    this.DeleteDocument();
+                }
             }
             catch (Exception)
             {

@@ -176,10 +176,9 @@ namespace GaldaVan.Tests
                 Assert.Equal(Errors.InvalidParameter, Assert.Throws<DocumentException>(() => doc.StartPage(Document.LastPage, 0, 1, new PageInfo(), 0)).Error);
                 doc.CloseDocument();
                 Assert.Equal(Errors.FileOpen, Assert.Throws<DocumentException>(() => doc.GeneratePDF(FilePath("no/such/folder.pdf"), null)).Error);
-                // The engine's DOCUMENT_CLOSED has no case in CheckError's table: it is Unknown.
-                DocumentException unknown = Assert.Throws<DocumentException>(() => doc.StartPage(Document.LastPage, 1, 1, new PageInfo(), 0));
-                Assert.Equal(Errors.Unknown, unknown.Error);
-                Assert.Equal("UnKnown", unknown.Descreption);
+                DocumentException closed = Assert.Throws<DocumentException>(() => doc.StartPage(Document.LastPage, 1, 1, new PageInfo(), 0));
+                Assert.Equal(Errors.DocumentClosed, closed.Error);
+                Assert.Equal("Document closed", closed.Descreption);
             }
             using (Document empty = ClosedDocument())
             {
