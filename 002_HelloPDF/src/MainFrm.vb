@@ -28,8 +28,10 @@ Public Class MainFrm
 		' Shrinks the height by 60, taking 30 off the top and 30 off the bottom, and keeps the
 		' full width so the text centres horizontally.
 		rectangle.Inflate(0, -30)
-        graphics.DrawString(GeneratedTxt.Text, font, New SolidBrush(Color.Black) _
+        graphics.DrawString(GeneratedTxt.Text, font, Brushes.Black _
          , rectangle, stringFormat)
+		font.Dispose()
+		stringFormat.Dispose()
 		graphics.Restore(state)
 	End Sub
 	Private Sub GenerateBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GenerateBtn.Click
@@ -40,8 +42,9 @@ Public Class MainFrm
 			Return
 		End If
 
+		Dim doc As Document = New Document()
+		Dim generated As Boolean = False
 		Try
-			Dim doc As Document = New Document()
 			doc.CreateDocument()
 
 			Dim pageInfo = New PageInfo()
@@ -57,6 +60,7 @@ Public Class MainFrm
 			doc.CloseDocument()
 			Try
 				doc.GeneratePDF(fileDialog.FileName, Nothing)
+				generated = True
 			Catch e1 As DocumentException
                 MessageBox.Show(e1.Descreption, "Error")
 			End Try
@@ -64,13 +68,14 @@ Public Class MainFrm
 			' Runs even when GeneratePDF fails, because that error is caught just above.
 			doc.DeleteDocument()
 		Catch e1 As DocumentException
+			' Dispose closes and deletes the document that the error left behind.
+			doc.Dispose()
 			MessageBox.Show(e1.Descreption, "Error")
 		End Try
 
-		' Also reached after a caught generation error, so a file that was never written ends in
-		' the open error.
+		' Only a file that this click wrote is opened; after a caught error nothing is.
 		Try
-			System.Diagnostics.Process.Start(fileDialog.FileName)
+			If generated Then System.Diagnostics.Process.Start(fileDialog.FileName)
 		Catch
 			Dim message As String = String.Format("Can't open {0}", fileDialog.FileName)
 			MessageBox.Show(message, "Hello PDF")
