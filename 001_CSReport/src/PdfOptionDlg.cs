@@ -6,8 +6,8 @@ using System.Windows.Forms;
 namespace CSReport
 {
     /// <summary>
-    /// Settings dialog for PDF export. Closing only hides it, so one instance and its _pdfOptions
-    /// carry over from one showing to the next.
+    /// Settings dialog for PDF export. A user's close only hides it, so one instance and its
+    /// _pdfOptions carry over from one showing to the next.
     /// </summary>
     public class PdfOptionDlg : Form
     {
@@ -535,6 +535,7 @@ namespace CSReport
             this.StartPosition = FormStartPosition.CenterScreen;
             this.Text = "PDF Option Dialog";
             this.FormClosing += new FormClosingEventHandler(this.PdfOptionDlg_FormClosing);
+            this.VisibleChanged += new EventHandler(this.PdfOptionDlg_VisibleChanged);
             this.groupBox1.ResumeLayout(false);
             this.groupBox1.PerformLayout();
             this.groupBox2.ResumeLayout(false);
@@ -552,6 +553,7 @@ namespace CSReport
         /// </summary>
         private void fillData(bool bFillToControl)
         {
+            uint number;
             if (bFillToControl)
             {
                 _pdfOptions.Title = _edtTitlete.Text;
@@ -562,9 +564,10 @@ namespace CSReport
                 _pdfOptions.Pdfcompress = _chkCompressPDF.Checked;
 
                 _pdfOptions.Jpgcompress = _chkCompressJPG.Checked;
-                // The text must parse as an unsigned integer. Convert.ToUInt32 throws on empty,
-                // non-numeric or negative text.
-                _pdfOptions.JpgQuality = Convert.ToUInt32(_edtJpgQuality.Text);
+                // Each number box is taken only when its text parses as an unsigned integer; empty,
+                // non-numeric or negative text is rejected and the option keeps its last value.
+                if (uint.TryParse(_edtJpgQuality.Text, out number))
+                    _pdfOptions.JpgQuality = number;
 
                 _pdfOptions.PdfGenerateImage = _chkImage.Checked;
                 _pdfOptions.PdfGenerateText = _chkText.Checked;
@@ -574,13 +577,15 @@ namespace CSReport
                 _pdfOptions.PdfShowMenuBar = _chkMenubar.Checked;
                 _pdfOptions.PdfShowWindowUI = _chkWindowsUI.Checked;
 
-                _pdfOptions.PageNo = Convert.ToUInt32(_edtFirstpage.Text);
+                if (uint.TryParse(_edtFirstpage.Text, out number))
+                    _pdfOptions.PageNo = number;
 
                 // Each combo index is cast straight to its enum, so the item order added in the
                 // constructor must match the enum member order.
                 _pdfOptions.Version = (GaldaVan.PdfVersion) _cmbVersion.SelectedIndex;
                 _pdfOptions.Magnification = (GaldaVan.PdfMagnification)_cmbMagification.SelectedIndex;
-                _pdfOptions.CustomMag = Convert.ToUInt32(_edtCustomsize.Text);
+                if (uint.TryParse(_edtCustomsize.Text, out number))
+                    _pdfOptions.CustomMag = number;
                 _pdfOptions.PageMode = (GaldaVan.PdfPageMode) _cmbPagemode.SelectedIndex;
                 _pdfOptions.PageLayout = (GaldaVan.PdfPageLayout) _cmbPagelayout.SelectedIndex;
 
@@ -595,6 +600,8 @@ namespace CSReport
                 _chkCompressPDF.Checked = _pdfOptions.Pdfcompress;
 
                 _chkCompressJPG.Checked = _pdfOptions.Jpgcompress;
+                // Setting Checked raises no Click, so the quality box follows it here.
+                _edtJpgQuality.Enabled = _chkCompressJPG.Checked;
                 _edtJpgQuality.Text = Convert.ToString(_pdfOptions.JpgQuality);
 
                 _chkImage.Checked = _pdfOptions.PdfGenerateImage;
@@ -631,10 +638,20 @@ namespace CSReport
 
         private void PdfOptionDlg_FormClosing(object sender, FormClosingEventArgs e)
         {
-            // Cancelling the close keeps the form alive for reuse. A title-bar close skips both
-            // button handlers, so edits stay in the controls without reaching _pdfOptions.
+            // A user's close is cancelled to keep the form alive for reuse; an application exit or
+            // a shutdown is let through. A title-bar close skips both button handlers, so its
+            // edits stay in the controls until the next showing drops them.
+            if (e.CloseReason != CloseReason.UserClosing)
+                return;
             e.Cancel = true;
             this.Hide();
+        }
+
+        private void PdfOptionDlg_VisibleChanged(object sender, EventArgs e)
+        {
+            // Each showing starts from the last OK values.
+            if (Visible)
+                fillData(false);
         }
 
         private void JpgCompressClicked(object sender, EventArgs e)

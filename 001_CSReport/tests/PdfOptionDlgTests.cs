@@ -79,6 +79,18 @@ namespace CSReport.Tests
                 Press(dialog, "bntCancel");
                 Assert.Equal("Kept", dialog.Options.Title);
                 Assert.Equal("Kept", Find(dialog, "_edtTitlete").Text);
+
+                // Empty number boxes are rejected on OK: the options keep their last values.
+                dialog.Show();
+                foreach (string name in new[] { "_edtJpgQuality", "_edtFirstpage", "_edtCustomsize" })
+                    Find(dialog, name).Text = "";
+                Press(dialog, "bntOk");
+                Assert.Equal(new uint[] { 1, 1, 100 }, new[] { dialog.Options.JpgQuality, dialog.Options.PageNo, dialog.Options.CustomMag });
+
+                // The hidden dialog lets an application exit through.
+                FormClosingEventArgs exit = new FormClosingEventArgs(CloseReason.ApplicationExitCall, false);
+                typeof(Form).GetMethod("OnFormClosing", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(dialog, new object[] { exit });
+                Assert.False(exit.Cancel);
             }
         }
     }
