@@ -342,6 +342,7 @@ Public Class MainForm
             graphics.DrawString(Me._tableFiledName(cols), _pageFont, _blackBrush, rectangle, _drawFormat)
             cols = cols + 1
         Loop
+        pen.Dispose()
 
         ' restore grphics
         graphics.Restore(state)
@@ -358,6 +359,7 @@ Public Class MainForm
         iconGraphics.DrawIcon(icon, rectz)
         graphics.DrawImage(iconBmp, rect)
         iconGraphics.Dispose()
+        iconBmp.Dispose()
 
     End Sub
 
@@ -368,18 +370,18 @@ Public Class MainForm
         ' The loop stops one short of _rows because row 0 of the grid is the header.
         Do While rows < (Me._rows - 1)
             rectangle = Me.RepGetRectangleAtTablePos(0, rows + 1, tableRectangle)
-            graphics.DrawString(_employeeData(rows * pageNumber).firstName, _pageFont, _blackBrush, rectangle, _drawFormat)
+            graphics.DrawString(_employeeData(pageNumber * Me._rows + rows).firstName, _pageFont, _blackBrush, rectangle, _drawFormat)
 
             ' draw second Cell
             rectangle = Me.RepGetRectangleAtTablePos(1, rows + 1, tableRectangle)
-            graphics.DrawString(_employeeData(rows * pageNumber).lastName, _pageFont, _blackBrush, rectangle, _drawFormat)
+            graphics.DrawString(_employeeData(pageNumber * Me._rows + rows).lastName, _pageFont, _blackBrush, rectangle, _drawFormat)
 
             ' draw third Cell
             rectangle = Me.RepGetRectangleAtTablePos(2, rows + 1, tableRectangle)
-            graphics.DrawString(_employeeData(rows * pageNumber).position, _pageFont, _blackBrush, rectangle, _drawFormat)
+            graphics.DrawString(_employeeData(pageNumber * Me._rows + rows).position, _pageFont, _blackBrush, rectangle, _drawFormat)
 
             ' draw fourth Cell
-            Dim Age As String = String.Format("{0}", _employeeData(rows * pageNumber).age)
+            Dim Age As String = String.Format("{0}", _employeeData(pageNumber * Me._rows + rows).age)
             rectangle = Me.RepGetRectangleAtTablePos(3, rows + 1, tableRectangle)
             graphics.DrawString(Age, _pageFont, _blackBrush, rectangle, _drawFormat)
 
@@ -389,7 +391,7 @@ Public Class MainForm
             ' on each side to 47.
             rectangle.Inflate(-(rectangle.Width / 3), -2)
 
-            DrawIconImage(graphics, _icons(_employeeData(rows * pageNumber).iconID), rectangle)
+            DrawIconImage(graphics, _icons(_employeeData(pageNumber * Me._rows + rows).iconID), rectangle)
 
             rows = rows + 1
         Loop
@@ -401,6 +403,7 @@ Public Class MainForm
         Dim state As Drawing2D.GraphicsState = graphics.Save
 
         'draw Table cells
+        Dim pen As Pen = New Pen(Color.White, 1)
         row = 1
         ' Row 0 is left to RepDrawTableHeader.
         Do While row < (Me._rows)
@@ -408,7 +411,6 @@ Public Class MainForm
             Do While cols < (Me._cols)
                 Dim rectangle As Rectangle = Me.RepGetRectangleAtTablePos(cols, row, rect)
                 rectangle.Inflate(1, 1)
-                Dim pen As Pen = New Pen(Color.White, 1)
 
                 graphics.FillRectangle(Me._cellBrush, rectangle)
                 graphics.DrawRectangle(pen, rectangle)
@@ -416,6 +418,7 @@ Public Class MainForm
             Loop
             row = row + 1
         Loop
+        pen.Dispose()
 
         ' restore grphics
         graphics.Restore(state)
@@ -451,10 +454,10 @@ Public Class MainForm
             Return
         End If
 
+        ' create document object
+        Dim document As GaldaVan.Document = New GaldaVan.Document
+        Dim generated As Boolean = False
         Try
-            ' create document object
-            Dim document As GaldaVan.Document = New GaldaVan.Document
-
             Dim progressDlg As ProgressDlg = New ProgressDlg
 
             AddHandler document.Progress, AddressOf progressDlg.Progress
@@ -505,6 +508,7 @@ Public Class MainForm
 
             Try
                 document.GeneratePDF(dlg.FileName, Me._pdfOptionDlg.Options)
+                generated = True
             Catch ex As GaldaVan.DocumentException
                 ' A generation error is reported here, so the dialog is still closed and the form
                 ' re-enabled below.
@@ -516,14 +520,16 @@ Public Class MainForm
 
             document.DeleteDocument()
         Catch ex As GaldaVan.DocumentException
+            ' Dispose closes and deletes the document that the error left behind.
+            document.Dispose()
             MessageBox.Show(ex.Descreption, "Error")
         End Try
 
         ' open viewer
         Try
-            ' This runs even after a failed export and opens the file with its associated
-            ' application. A missing file shows the message below.
-            System.Diagnostics.Process.Start(dlg.FileName)
+            ' Only a file that this export wrote is opened, with its associated application. A
+            ' file that cannot be opened shows the message below.
+            If generated Then System.Diagnostics.Process.Start(dlg.FileName)
         Catch
             Dim s As String = String.Format("Can't open {0}", dlg.FileName)
 

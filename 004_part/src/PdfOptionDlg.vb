@@ -73,6 +73,7 @@ Partial Public Class PdfOptionDlg
     ''' True reads the controls into _pdfOptions. False writes _pdfOptions back into the controls.
     ''' </summary>
     Private Sub fillData(ByVal bFillControls As Boolean)
+        Dim number As UInteger
         If bFillControls Then
             _pdfOptions.Title = _edtTitlete.Text
             _pdfOptions.Subject = _edtSubject.Text
@@ -81,9 +82,9 @@ Partial Public Class PdfOptionDlg
 
             _pdfOptions.Pdfcompress = _chkCompressPDF.Checked
             _pdfOptions.Jpgcompress = _chkCompressJPG.Checked
-            ' Convert.ToUInt32 throws on empty, non-numeric or negative text. The first page and
-            ' custom size boxes have no guard.
-            _pdfOptions.JpgQuality = Convert.ToUInt32(_edtJpgQuality.Text)
+            ' Each number box is taken only when its text parses as an unsigned integer; empty,
+            ' non-numeric or negative text is rejected and the option keeps its last value.
+            If UInteger.TryParse(_edtJpgQuality.Text, number) Then _pdfOptions.JpgQuality = number
 
             _pdfOptions.PdfGenerateImage = _chkImage.Checked
             _pdfOptions.PdfGenerateText = _chkText.Checked
@@ -93,12 +94,12 @@ Partial Public Class PdfOptionDlg
             _pdfOptions.PdfShowMenuBar = _chkMenubar.Checked
             _pdfOptions.PdfShowWindowUI = _chkWindowsUI.Checked
 
-            _pdfOptions.PageNo = Convert.ToUInt32(_edtFirstpage.Text)
+            If UInteger.TryParse(_edtFirstpage.Text, number) Then _pdfOptions.PageNo = number
             ' Each combo index is cast straight to its enum, so the item order in the constructor
             ' must match the enum member order.
             _pdfOptions.Version = CType(_cmbVersion.SelectedIndex, PdfVersion)
             _pdfOptions.Magnification = CType(_cmbMagification.SelectedIndex, PdfMagnification)
-            _pdfOptions.CustomMag = Convert.ToUInt32(_edtCustomsize.Text)
+            If UInteger.TryParse(_edtCustomsize.Text, number) Then _pdfOptions.CustomMag = number
             _pdfOptions.PageMode = CType(_cmbPagemode.SelectedIndex, PdfPageMode)
             _pdfOptions.PageLayout = CType(_cmbPagelayout.SelectedIndex, PdfPageLayout)
         Else
@@ -109,6 +110,8 @@ Partial Public Class PdfOptionDlg
 
             _chkCompressPDF.Checked = _pdfOptions.Pdfcompress
             _chkCompressJPG.Checked = _pdfOptions.Jpgcompress
+            ' Setting Checked raises no Click, so the quality box follows it here.
+            _edtJpgQuality.Enabled = _chkCompressJPG.Checked
             _edtJpgQuality.Text = Convert.ToString(_pdfOptions.JpgQuality)
 
             _chkImage.Checked = _pdfOptions.PdfGenerateImage
@@ -140,12 +143,18 @@ Partial Public Class PdfOptionDlg
     End Sub
     Private Sub PdfOptionDlg_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         ' Closing is turned into hiding so that the same instance, and the options in it, survive
-        ' and can be shown again. Closing never disposes the form, so the owner must dispose it.
-        ' ShowDialog's close keeps the form as it is; a modal close that is cancelled instead
-        ' leaves the owner window blocked under Mono.
-        If Me.Modal Then Return
+        ' and can be shown again. A user's close never disposes the form, so the owner must
+        ' dispose it. ShowDialog's close keeps the form as it is; a modal close that is cancelled
+        ' instead leaves the owner window blocked under Mono. An application exit or a shutdown
+        ' is let through.
+        If Me.Modal OrElse e.CloseReason <> CloseReason.UserClosing Then Return
         e.Cancel = True
         Me.Hide()
+    End Sub
+    Private Sub PdfOptionDlg_VisibleChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Me.VisibleChanged
+        ' Each showing starts from the last OK values, so edits that a title-bar close left in the
+        ' controls are dropped.
+        If Me.Visible Then fillData(False)
     End Sub
     Private Sub _edtJpgQuality_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _edtJpgQuality.TextChanged
         Dim quality As UInteger

@@ -80,7 +80,7 @@ Public Class MainFormTests
         Dim pdfFile = Path.Combine(_dir, "cancelled.pdf")
         Dim driver As New ModalDriver(ModalDriver.SaveAs(pdfFile), ModalDriver.Press("Cancel"))
         driver.Click(_form, "generatePDFToolStripMenuItem_Click")
-        Assert.Equal({"Generate PDF file ", "Error"}, driver.Captions.Skip(1).Take(2))
+        Assert.Equal({"Generate PDF file ", "Error"}, driver.Captions.Skip(1))
         Assert.False(File.Exists(pdfFile))
         Assert.True(_form.Enabled)
     End Sub
@@ -115,6 +115,21 @@ Public Class MainFormTests
         Assert.Equal("Kept", OptionDlg.Options.Title)
         Assert.Equal("Kept", OptionDlg.Controls.Find("_edtTitlete", True)(0).Text)
         Assert.False(OptionDlg.Visible)
+
+        ' Empty number boxes are rejected on OK: the options keep their last values.
+        Call New ModalDriver(Sub(dialog)
+                                 ClickControl(dialog.Controls.Find("_chkCompressJPG", True)(0))
+                                 For Each name In {"_edtJpgQuality", "_edtFirstpage", "_edtCustomsize"}
+                                     Edit(name, "")(dialog)
+                                 Next
+                                 ModalDriver.Press("Ok")(dialog)
+                             End Sub).Click(_form, "pDFOptionsToolStripMenuItem_Click")
+        Assert.Equal({1UI, 1UI, 100UI}, {OptionDlg.Options.JpgQuality, OptionDlg.Options.PageNo, OptionDlg.Options.CustomMag})
+
+        ' The hidden dialog lets an application exit through.
+        Dim exitArgs As New FormClosingEventArgs(CloseReason.ApplicationExitCall, False)
+        GetType(Form).GetMethod("OnFormClosing", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(OptionDlg, {exitArgs})
+        Assert.False(exitArgs.Cancel)
     End Sub
 
     <Fact>
