@@ -1,5 +1,4 @@
 using System;
-using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 using System.Drawing;
 
@@ -134,7 +133,7 @@ namespace GaldaVan
         /// <summary>
         /// Null until the native side supplies a handle. DeleteDocument resets it to null.
         /// </summary>
-        private unsafe void* _galdaVanHandle;
+        private IntPtr _galdaVanHandle;
 
         //
         // Summary:
@@ -142,14 +141,7 @@ namespace GaldaVan
         public virtual void OnProgress(DocumentProgressEventArgs e)
         {
             // Handler exceptions propagate to the caller of OnProgress.
-            try
-            {
-                this.raise_Progress(this, e);
-            }
-            catch (Exception e2)
-            {
-                throw e2;
-            }
+            this.raise_Progress(this, e);
         }
 
         //
@@ -239,27 +231,23 @@ namespace GaldaVan
             pPdfOption.Magnification = options.Magnification;
             pPdfOption.CustomMagnification = options.CustomMag;
             pPdfOption.JPGQuality = options.JpgQuality;
-            pPdfOption.Flags = 0;
             // Content bit mask: image is 1, text is 2 and graphics is 4. For example, enabling
             // image and text gives 3, and enabling all three gives 7.
-            int num = (options.PdfGenerateGraphics ? 4 : 0) | (options.PdfGenerateImage ? 1 : 0) | (options.PdfGenerateText ? 2 : 0);
-            pPdfOption.Flags = (uint)num;
-            pPdfOption.Interface = 0;
+            pPdfOption.Flags = (options.PdfGenerateGraphics ? MzGenerateOptions.MZ_GENERATE_GRAPHICS : 0) | (options.PdfGenerateImage ? MzGenerateOptions.MZ_GENERATE_IMAGES : 0) | (options.PdfGenerateText ? MzGenerateOptions.MZ_GENERATE_TEXT : 0);
             // Inverted mask: a bit is set when the item is hidden. Toolbar is 1, menu bar is 2 and
             // window UI is 4, so the default all-false options give 7 and showing everything gives
             // 0.
-            int num2 = (options.PdfShowMenuBar ? 0 : 2) | (options.PdfShowToolbar ? 0 : 1) | (options.PdfShowWindowUI ? 0 : 4);
-            pPdfOption.Interface = (uint)num2;
+            pPdfOption.Interface = (options.PdfShowMenuBar ? 0u : 2) | (options.PdfShowToolbar ? 0u : 1) | (options.PdfShowWindowUI ? 0u : 4);
         }
 
         //
         // Summary:
         //     Initializes a new instance of the GaldaVan.Document class.
-        public unsafe Document()
+        public Document()
         {
             // No native document exists yet; every native call receives this null handle until one
             // is assigned.
-            _galdaVanHandle = (void*)0;
+            _galdaVanHandle = IntPtr.Zero;
         }
 
         /// <summary>
@@ -290,15 +278,15 @@ namespace GaldaVan
         //
         // Exceptions:
         //   T:GaldaVan.DocumentException:
-        public unsafe void CreateDocument()
+        public void CreateDocument()
         {
             IntPtr handle;
-            int num = MzPdfWrapper.mzCreateDocument(out handle);
-            if (num < 0)
+            int ret = MzPdfWrapper.mzCreateDocument(out handle);
+            if (ret < 0)
             {
-                CheckError(num);
+                CheckError(ret);
             }
-            _galdaVanHandle = (void*)handle;
+            _galdaVanHandle = handle;
         }
 
         //
@@ -328,35 +316,32 @@ namespace GaldaVan
         //   T:System.OutOfMemoryException:
         //
         //   T:GaldaVan.DocumentException:
-        public unsafe bool StartPage(uint uIndex,double dPageWidth,double dPageHeight,PageInfo pageInfo,int nFlags)
+        public bool StartPage(uint uIndex,double dPageWidth,double dPageHeight,PageInfo pageInfo,int nFlags)
         {
-            MZPAGEINFO ptr = new MZPAGEINFO();
-            ptr.uStructSize = (uint)Marshal.SizeOf(typeof(MZPAGEINFO));
+            MZPAGEINFO nativePageInfo = new MZPAGEINFO();
+            nativePageInfo.uStructSize = (uint)Marshal.SizeOf(typeof(MZPAGEINFO));
             // The size goes in the first field so the native side can verify the structure it
             // receives.
-            int num = MzPdfWrapper.mzStartPage((IntPtr)_galdaVanHandle, uIndex, dPageWidth, dPageHeight, ref ptr, nFlags);
-            if (num < 0)
+            int ret = MzPdfWrapper.mzStartPage(_galdaVanHandle, uIndex, dPageWidth, dPageHeight, ref nativePageInfo, nFlags);
+            if (ret < 0)
             {
-                CheckError(num);
+                CheckError(ret);
             }
             // Page details are read only on an exact Success. Any other non-negative result leaves
             // pageInfo unchanged.
-            if (num == (int)Errors.Success)
+            if (ret == (int)Errors.Success)
             {
                 // The native side provides a device context, which GDI+ wraps for drawing on the
                 // page.
-                IntPtr hdc = ptr.hPageDC;
-                pageInfo.SetPageGraphics = Graphics.FromHdc(hdc);
-                pageInfo.SetxDPI = ptr.xDPI;
-                pageInfo.SetyDPI = ptr.yDPI;
-                int num2 = ptr.rcPagePx.top;
-                int num3 = ptr.rcPagePx.left;
+                pageInfo.SetPageGraphics = Graphics.FromHdc(nativePageInfo.hPageDC);
+                pageInfo.SetxDPI = nativePageInfo.xDPI;
+                pageInfo.SetyDPI = nativePageInfo.yDPI;
                 // The native structure stores left, top, right and bottom. For example, 10, 20,
                 // 610 and 820 give a 600 by 800 rectangle at (10, 20).
-                Rectangle setPageRectangle = new Rectangle(num3, num2, ptr.rcPagePx.right - num3, ptr.rcPagePx.bottom - num2);
-                pageInfo.SetPageRectangle = setPageRectangle;
+                RECT rcPagePx = nativePageInfo.rcPagePx;
+                pageInfo.SetPageRectangle = Rectangle.FromLTRB(rcPagePx.left, rcPagePx.top, rcPagePx.right, rcPagePx.bottom);
             }
-            return num == (int)Errors.Success;
+            return ret == (int)Errors.Success;
         }
 
         //
@@ -365,12 +350,12 @@ namespace GaldaVan
         //
         // Exceptions:
         //   T:GaldaVan.DocumentException:
-        public unsafe void EndCurrentPage()
+        public void EndCurrentPage()
         {
-            int num = MzPdfWrapper.mzEndCurrentPage((IntPtr)_galdaVanHandle);
-            if (num < 0)
+            int ret = MzPdfWrapper.mzEndCurrentPage(_galdaVanHandle);
+            if (ret < 0)
             {
-                CheckError(num);
+                CheckError(ret);
             }
         }
 
@@ -380,12 +365,12 @@ namespace GaldaVan
         //
         // Exceptions:
         //   T:GaldaVan.DocumentException:
-        public unsafe void CloseDocument()
+        public void CloseDocument()
         {
-            int num = MzPdfWrapper.mzCloseDocument((IntPtr)_galdaVanHandle);
-            if (num < 0)
+            int ret = MzPdfWrapper.mzCloseDocument(_galdaVanHandle);
+            if (ret < 0)
             {
-                CheckError(num);
+                CheckError(ret);
             }
         }
 
@@ -402,26 +387,26 @@ namespace GaldaVan
         //
         // Exceptions:
         //   T:GaldaVan.DocumentException:
-        public unsafe void GeneratePDF(string fileName, PdfOptions options)
+        public void GeneratePDF(string fileName, PdfOptions options)
         {
             MZPDFOPTIONSW pdfOption = new MZPDFOPTIONSW();
             FillPdfOption(ref pdfOption, options ?? new PdfOptions());
             // The delegate and the thunk handle stay alive until the native call returns.
             MzPdfWrapper.PDFProgressCallback callback = DocumentThunk.PDFProgressCallBack;
             IntPtr pData = new DocumentThunk(this).GetThunkHandle();
-            int num;
+            int ret;
             try
             {
-                num = MzPdfWrapper.mzGeneratePDFW((IntPtr)_galdaVanHandle, fileName, ref pdfOption, callback, pData);
+                ret = MzPdfWrapper.mzGeneratePDFW(_galdaVanHandle, fileName, ref pdfOption, callback, pData);
             }
             finally
             {
                 GC.KeepAlive(callback);
                 DocumentThunk.FreeThunkHandle(pData);
             }
-            if (num < 0)
+            if (ret < 0)
             {
-                CheckError(num);
+                CheckError(ret);
             }
         }
 
@@ -431,15 +416,15 @@ namespace GaldaVan
         //
         // Exceptions:
         //   T:GaldaVan.DocumentException:
-        public unsafe void DeleteDocument()
+        public void DeleteDocument()
         {
-            int num = MzPdfWrapper.mzDeleteDocument((IntPtr)_galdaVanHandle);
+            int ret = MzPdfWrapper.mzDeleteDocument(_galdaVanHandle);
             // The handle is cleared before the error check, so a throw still leaves the object
             // without a stale handle.
-            _galdaVanHandle = (void*)0;
-            if (num < 0)
+            _galdaVanHandle = IntPtr.Zero;
+            if (ret < 0)
             {
-                CheckError(num);
+                CheckError(ret);
             }
         }
 
@@ -487,7 +472,7 @@ namespace GaldaVan
         //
         // Parameters:
         //   disposing:
-        protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool disposing)
+        protected virtual void Dispose(bool disposing)
         {
             // There is no finalizer, so the native document is released only through an explicit
             // Dispose.
