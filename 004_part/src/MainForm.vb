@@ -96,13 +96,13 @@ Public Class MainForm
     ''' </summary>
     Private Sub RepFillDataRandomly()
         Dim randgenerator As System.Random
-        Dim pages As Integer = _rows * _pagesNumber
+        Dim records As Integer = _rows * _pagesNumber
 
-        ReDim _employeeData(pages - 1)
+        ReDim _employeeData(records - 1)
 
         randgenerator = New Random
         Dim index As Integer = 0
-        Do While index < pages
+        Do While index < records
             ' Next() is never negative, so Mod 5 gives an index from 0 to 4, matching the five
             ' entries in each name list.
             _employeeData(index).firstName = _firstNameList(randgenerator.Next() Mod (list_random_number))
@@ -331,7 +331,7 @@ Public Class MainForm
         Dim pen As Pen = New Pen(Color.White)
         Dim cols As Integer = 0
 
-        Do While cols <= 4
+        Do While cols <= icon_col
             Dim rectangle As Rectangle = Me.RepGetRectangleAtTablePos(cols, 0, tableRectangle)
             ' Growing the cell by one pixel each side makes neighbouring borders overlap into a
             ' single white line. The later -2 gives the text a vertical margin.
@@ -369,24 +369,24 @@ Public Class MainForm
 
         ' The loop stops one short of _rows because row 0 of the grid is the header.
         Do While rows < (Me._rows - 1)
-            rectangle = Me.RepGetRectangleAtTablePos(0, rows + 1, tableRectangle)
+            rectangle = Me.RepGetRectangleAtTablePos(first_name_col, rows + 1, tableRectangle)
             graphics.DrawString(_employeeData(pageNumber * Me._rows + rows).firstName, _pageFont, _blackBrush, rectangle, _drawFormat)
 
             ' draw second Cell
-            rectangle = Me.RepGetRectangleAtTablePos(1, rows + 1, tableRectangle)
+            rectangle = Me.RepGetRectangleAtTablePos(last_name_col, rows + 1, tableRectangle)
             graphics.DrawString(_employeeData(pageNumber * Me._rows + rows).lastName, _pageFont, _blackBrush, rectangle, _drawFormat)
 
             ' draw third Cell
-            rectangle = Me.RepGetRectangleAtTablePos(2, rows + 1, tableRectangle)
+            rectangle = Me.RepGetRectangleAtTablePos(position_col, rows + 1, tableRectangle)
             graphics.DrawString(_employeeData(pageNumber * Me._rows + rows).position, _pageFont, _blackBrush, rectangle, _drawFormat)
 
             ' draw fourth Cell
             Dim Age As String = String.Format("{0}", _employeeData(pageNumber * Me._rows + rows).age)
-            rectangle = Me.RepGetRectangleAtTablePos(3, rows + 1, tableRectangle)
+            rectangle = Me.RepGetRectangleAtTablePos(age_col, rows + 1, tableRectangle)
             graphics.DrawString(Age, _pageFont, _blackBrush, rectangle, _drawFormat)
 
             ' draw fifith Cell
-            rectangle = Me.RepGetRectangleAtTablePos(4, rows + 1, tableRectangle)
+            rectangle = Me.RepGetRectangleAtTablePos(icon_col, rows + 1, tableRectangle)
             ' This keeps the middle third of the cell width. For example, width 139 shrinks by 46
             ' on each side to 47.
             rectangle.Inflate(-(rectangle.Width / 3), -2)
@@ -471,10 +471,10 @@ Public Class MainForm
                 Dim pageInfo As PageInfo = New PageInfo
 
                 ' The page size is passed in inches and pageInfo is filled by this call.
-                Dim hasmorepage As Boolean = document.StartPage(System.UInteger.MaxValue, page_width_inch, page_height_inch, pageInfo, 0)
+                Dim pageStarted As Boolean = document.StartPage(System.UInteger.MaxValue, page_width_inch, page_height_inch, pageInfo, 0)
 
                 ' Debug.Assert only runs in debug builds.
-                Debug.Assert(hasmorepage <> 0, "Internal error")
+                Debug.Assert(pageStarted, "Internal error")
 
                 ' Inches times DPI, rounded to whole pixels by adding 0.5. For example, 8.5 × 300
                 ' = 2550.

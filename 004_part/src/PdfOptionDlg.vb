@@ -164,11 +164,11 @@ Partial Public Class PdfOptionDlg
         End If
         ' Out-of-range values are clamped to 1..100, for example "250" becomes "100". Setting Text
         ' runs this handler once more with a value already in range.
-        If Convert.ToUInt32(_edtJpgQuality.Text) > 100 Then
+        If quality > 100 Then
             _edtJpgQuality.Text = "100"
             _edtJpgQuality.SelectAll()
         End If
-        If Convert.ToUInt32(_edtJpgQuality.Text) < 1 Then
+        If quality < 1 Then
             _edtJpgQuality.Text = "1"
             _edtJpgQuality.SelectAll()
         End If

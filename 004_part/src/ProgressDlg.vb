@@ -27,7 +27,7 @@ Public Class ProgressDlg
         e.Cancel = _cancel
     End Sub
 
-    Private Sub button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancel.Click
+    Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         _cancel = True
         Me.Close()
     End Sub
