@@ -17,7 +17,7 @@ Public Class MainFrm
         Me.Text = "Hello PDF VB 64 Demo- Galderex Soft"
 
     End Sub
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub MainFrm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.MaximizeBox = False
     End Sub
 	Private Sub DrawSimplieString(ByVal graphics As Graphics, ByVal rectangle As Rectangle)
@@ -50,10 +50,8 @@ Public Class MainFrm
 			Dim pageInfo = New PageInfo()
 			doc.StartPage(UInteger.MaxValue, 8.5, 11, pageInfo, 0)
 
-			' Full page in device units, for example 612 by 792 at 72 DPI. The mixed types make
-			' the array Double, and each value is rounded to Integer below.
-			Dim margin = {0, 0, 8.5 * pageInfo.xDPI, CType(11 * pageInfo.ydpi, Integer)}
-			Dim printRectangle = New Rectangle(CType(margin(0), Integer), CType(margin(1), Integer), CType(margin(2), Integer), CType(margin(3), Integer))
+			' Full page in device units, for example 612 by 792 at 72 DPI.
+			Dim printRectangle = New Rectangle(0, 0, CType(8.5 * pageInfo.xDPI, Integer), CType(11 * pageInfo.yDPI, Integer))
 			DrawSimplieString(pageInfo.PageGraphics, printRectangle)
 
 			doc.EndCurrentPage()
